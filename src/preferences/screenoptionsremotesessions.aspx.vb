@@ -58,10 +58,6 @@ Partial Public Class preferences_screenoptionsremotesessions
         Return store.<User>.FirstOrDefault(Function(account) account.@Name = User.Identity.Name)
     End Function
 
-    Private Shared Sub SelectValue(list As ListControl, value As String)
-        If Not String.IsNullOrEmpty(value) Then list.SelectedValue = value
-    End Sub
-
     Private Sub Page_Load(sender As Object, e As EventArgs) Handles Me.Load
         Title = "Screen Options"
         Dim account As XElement = FindAccount(LoadStore())
@@ -71,10 +67,10 @@ Partial Public Class preferences_screenoptionsremotesessions
         SaveButton.Enabled = mayModify
         If IsPostBack OrElse account Is Nothing Then Return
         HostsRecords.Text = account.@HostsRecords
-        SelectValue(HostsPagerStyleRadioButton, account.@HostsPagerStyleRadioButton)
+        HostsPagerStyleRadioButton.SelectedValue = account.@HostsPagerStyleRadioButton
         ShowRemoteSessionStats.Checked = account.@ShowRemoteSessionStats = "True"
         RefreshRemoteSessionGraph.SelectedValue = account.@RefreshRemoteSessionGraph
-        SelectValue(RemoteSessionGraphType, account.@RemoteSessionGraphType)
+        RemoteSessionGraphType.SelectedValue = account.@RemoteSessionGraphType
         RemoteSessionGraphTheme.SelectedValue = account.@RemoteSessionGraphTheme
     End Sub
 
@@ -87,13 +83,14 @@ Partial Public Class preferences_screenoptionsremotesessions
             account = <User Name=<%= User.Identity.Name %>/>
             store.Add(account)
         End If
-        ' Text that is no whole number leaves the saved number as it was.
+        ' Text that is no whole number leaves the saved number as it was. A radio list with nothing
+        ' chosen drops its value, which Page_Load then leaves unset.
         Dim records As Long
         If Long.TryParse(HostsRecords.Text, records) Then account.@HostsRecords = Math.Min(Math.Max(records, 1), 1000).ToString()
-        account.@HostsPagerStyleRadioButton = HostsPagerStyleRadioButton.SelectedValue
+        account.@HostsPagerStyleRadioButton = HostsPagerStyleRadioButton.SelectedItem?.Value
         account.@ShowRemoteSessionStats = ShowRemoteSessionStats.Checked.ToString()
         account.@RefreshRemoteSessionGraph = RefreshRemoteSessionGraph.SelectedValue
-        account.@RemoteSessionGraphType = RemoteSessionGraphType.SelectedValue
+        account.@RemoteSessionGraphType = RemoteSessionGraphType.SelectedItem?.Value
         account.@RemoteSessionGraphTheme = RemoteSessionGraphTheme.SelectedValue
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(StorePath))
         store.Save(StorePath)
