@@ -268,7 +268,6 @@ Namespace ASP
         Private Function BuildNumericPagesItem() As ListItem
             Dim item As New ListItem()
             item.Value = "Numeric Pages"
-            item.Text = ""
             item.Text = "Numeric Pages"
             Return item
         End Function
