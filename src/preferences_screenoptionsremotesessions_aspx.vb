@@ -195,12 +195,9 @@ Namespace ASP
         End Function
 
         Private Sub BuildTabs(tabs As RadTabCollection)
-            Dim numberOfRecordsTab As RadTab = BuildNumberOfRecordsTab()
-            tabs.Add(numberOfRecordsTab)
-            Dim gridPagingStyleTab As RadTab = BuildGridPagingStyleTab()
-            tabs.Add(gridPagingStyleTab)
-            Dim statisticsTab As RadTab = BuildStatisticsTab()
-            tabs.Add(statisticsTab)
+            tabs.Add(BuildNumberOfRecordsTab())
+            tabs.Add(BuildGridPagingStyleTab())
+            tabs.Add(BuildStatisticsTab())
         End Sub
 
         Private Function BuildRadTabStrip1() As RadTabStrip
@@ -273,12 +270,9 @@ Namespace ASP
         End Function
 
         Private Sub BuildPagerStyleItems(items As ListItemCollection)
-            Dim nextPrevItem As ListItem = BuildNextPrevItem()
-            items.Add(nextPrevItem)
-            Dim sliderItem As ListItem = BuildSliderItem()
-            items.Add(sliderItem)
-            Dim numericPagesItem As ListItem = BuildNumericPagesItem()
-            items.Add(numericPagesItem)
+            items.Add(BuildNextPrevItem())
+            items.Add(BuildSliderItem())
+            items.Add(BuildNumericPagesItem())
         End Sub
 
         Private Function BuildHostsPagerStyleRadioButton() As RadioButtonList
@@ -511,29 +505,18 @@ Namespace ASP
         End Function
 
         Private Sub BuildRefreshItems(items As RadComboBoxItemCollection)
-            Dim disabledItem As RadComboBoxItem = BuildRefreshDisabledItem()
             ' Disable Refresh is the first item, so it is what the combo shows when page code
             ' selects nothing else.
-            items.Add(disabledItem)
-            Dim item60 As RadComboBoxItem
-            Dim item1 As RadComboBoxItem = BuildRefresh1MinuteItem()
-            items.Add(item1)
-            Dim item2 As RadComboBoxItem = BuildRefresh2MinutesItem()
-            items.Add(item2)
-            Dim item3 As RadComboBoxItem = BuildRefresh3MinutesItem()
-            items.Add(item3)
-            Dim item4 As RadComboBoxItem = BuildRefresh4MinutesItem()
-            items.Add(item4)
-            Dim item5 As RadComboBoxItem = BuildRefresh5MinutesItem()
-            items.Add(item5)
-            Dim item10 As RadComboBoxItem = BuildRefresh10MinutesItem()
-            items.Add(item10)
-            Dim item15 As RadComboBoxItem = BuildRefresh15MinutesItem()
-            items.Add(item15)
-            Dim item30 As RadComboBoxItem = BuildRefresh30MinutesItem()
-            items.Add(item30)
-            item60 = BuildRefresh60MinutesItem()
-            items.Add(item60)
+            items.Add(BuildRefreshDisabledItem())
+            items.Add(BuildRefresh1MinuteItem())
+            items.Add(BuildRefresh2MinutesItem())
+            items.Add(BuildRefresh3MinutesItem())
+            items.Add(BuildRefresh4MinutesItem())
+            items.Add(BuildRefresh5MinutesItem())
+            items.Add(BuildRefresh10MinutesItem())
+            items.Add(BuildRefresh15MinutesItem())
+            items.Add(BuildRefresh30MinutesItem())
+            items.Add(BuildRefresh60MinutesItem())
         End Sub
 
         Private Function BuildRefreshRemoteSessionGraph() As RadComboBox
@@ -588,12 +571,9 @@ Namespace ASP
         End Function
 
         Private Sub BuildGraphTypeItems(items As ListItemCollection)
-            Dim areaItem As ListItem = BuildAreaItem()
-            items.Add(areaItem)
-            Dim lineItem As ListItem = BuildLineItem()
-            items.Add(lineItem)
-            Dim barItem As ListItem = BuildBarItem()
-            items.Add(barItem)
+            items.Add(BuildAreaItem())
+            items.Add(BuildLineItem())
+            items.Add(BuildBarItem())
         End Sub
 
         Private Function BuildRemoteSessionGraphType() As RadioButtonList
@@ -709,30 +689,18 @@ Namespace ASP
         End Function
 
         Private Sub BuildThemeItems(items As RadComboBoxItemCollection)
-            Dim defaultItem As RadComboBoxItem = BuildDefaultThemeItem()
             ' Default is first, so it is what the combo shows when page code selects nothing else.
-            items.Add(defaultItem)
-            Dim moonlightItem, flatItem As RadComboBoxItem
-            Dim blueOpalItem As RadComboBoxItem = BuildBlueOpalThemeItem()
-            items.Add(blueOpalItem)
-            Dim bootstrapItem As RadComboBoxItem = BuildBootstrapThemeItem()
-            items.Add(bootstrapItem)
-            Dim silverItem As RadComboBoxItem = BuildSilverThemeItem()
-            items.Add(silverItem)
-            Dim uniformItem As RadComboBoxItem = BuildUniformThemeItem()
-            items.Add(uniformItem)
-            Dim metroItem As RadComboBoxItem = BuildMetroThemeItem()
-            items.Add(metroItem)
-            Dim blackItem As RadComboBoxItem = BuildBlackThemeItem()
-            items.Add(blackItem)
-            Dim metroBlackItem As RadComboBoxItem = BuildMetroBlackThemeItem()
-            items.Add(metroBlackItem)
-            Dim highContrastItem As RadComboBoxItem = BuildHighContrastThemeItem()
-            items.Add(highContrastItem)
-            moonlightItem = BuildMoonlightThemeItem()
-            items.Add(moonlightItem)
-            flatItem = BuildFlatThemeItem()
-            items.Add(flatItem)
+            items.Add(BuildDefaultThemeItem())
+            items.Add(BuildBlueOpalThemeItem())
+            items.Add(BuildBootstrapThemeItem())
+            items.Add(BuildSilverThemeItem())
+            items.Add(BuildUniformThemeItem())
+            items.Add(BuildMetroThemeItem())
+            items.Add(BuildBlackThemeItem())
+            items.Add(BuildMetroBlackThemeItem())
+            items.Add(BuildHighContrastThemeItem())
+            items.Add(BuildMoonlightThemeItem())
+            items.Add(BuildFlatThemeItem())
         End Sub
 
         Private Function BuildRemoteSessionGraphTheme() As RadComboBox
