@@ -59,8 +59,7 @@ Namespace ASP
         End Function
 
         Private Function BuildTitle() As HtmlTitle
-            Dim ctrl As New HtmlTitle()
-            Return ctrl
+            Return New HtmlTitle()
         End Function
 
         Private Function BuildLitHead() As Literal
