@@ -910,7 +910,7 @@ Namespace ASP
             AddWrappedFileDependencies(fileDependencies)
             ' Turns on request validation for this request. Later reads of Form, QueryString or
             ' Cookies then throw HttpRequestValidationException when a value looks like markup.
-            ' Text such as "<5" typed into HostsRecords therefore fails when page code reads it,
+            ' Text such as "<b>" typed into HostsRecords therefore fails when page code reads it,
             ' not at this line.
             Request.ValidateInput()
         End Sub
